@@ -198,7 +198,7 @@ Public Class MainForm
             If (i = LogEditListView.SelectedItems.Count - 1) Then
                 data.Append(oneLineStr) '最終行は改行しない
             Else
-                data.AppendLine(oneLineStr)
+                data.Append(oneLineStr & vbCrLf)
             End If
         Next
 
@@ -291,7 +291,7 @@ Public Class MainForm
             If (i = LogEditListView.SelectedItems.Count - 1) Then
                 data.Append(oneLineStr) '最終行は改行しない
             Else
-                data.AppendLine(oneLineStr)
+                data.Append(oneLineStr & vbCrLf)
             End If
         Next
 
