@@ -1,0 +1,37 @@
+Imports System.Reflection
+
+Public Class StartTests
+
+    Private Const Hidden As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+
+    <Test>
+    Public Sub MainFormStartsAndKeepsItsBoundsInTheIniFile()
+        Dim ini As String = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), "DOL_LogEditor.ini")
+        File.Delete(ini)
+        Try
+            Dim app As New Global.DOL_LogEditor.My.MyApplication
+            GetType(Global.DOL_LogEditor.My.MyApplication).GetMethod("OnCreateMainForm", Hidden).Invoke(app, Nothing)
+            Dim form As MainForm = GetType(Global.DOL_LogEditor.My.MyApplication).GetProperty("MainForm", Hidden).GetValue(app)
+            form.Show()
+            Application.DoEvents()
+
+            form.Location = New Point(120, 90)
+            Application.DoEvents()
+            Assert.That(File.ReadAllLines(ini), Has.Member("Top=90").And.Member("Left=120"))
+            form.Size = New Size(700, 500)
+            Application.DoEvents()
+            Assert.That(File.ReadAllLines(ini), Has.Member("Height=500").And.Member("Width=700"))
+            form.Close()
+            Assert.That(File.ReadAllLines(ini), Has.Member("[MainForm]").And.Member("WindowState=0"))
+
+            Using again As New MainForm
+                again.Show()
+                Application.DoEvents()
+                Assert.That(again.Bounds, [Is].EqualTo(New Rectangle(120, 90, 700, 500)))
+            End Using
+        Finally
+            File.Delete(ini)
+        End Try
+    End Sub
+
+End Class
