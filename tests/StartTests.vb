@@ -4,9 +4,10 @@ Public Class StartTests
 
     Private Const Hidden As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
 
+    Private ReadOnly ini As String = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), "DOL_LogEditor.ini")
+
     <Test>
     Public Sub MainFormStartsAndKeepsItsBoundsInTheIniFile()
-        Dim ini As String = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), "DOL_LogEditor.ini")
         File.Delete(ini)
         Try
             Dim app As New Global.DOL_LogEditor.My.MyApplication
@@ -28,6 +29,23 @@ Public Class StartTests
                 again.Show()
                 Application.DoEvents()
                 Assert.That(again.Bounds, [Is].EqualTo(New Rectangle(120, 90, 700, 500)))
+            End Using
+        Finally
+            File.Delete(ini)
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub APlacePartlyOffTheScreenIsNotKept()
+        File.Delete(ini)
+        Try
+            Using form As New MainForm
+                form.Show()
+                form.Location = New Point(100, 50)
+                Application.DoEvents()
+                form.Left = Screen.PrimaryScreen.Bounds.Width - form.Width \ 2
+                Application.DoEvents()
+                Assert.That(File.ReadAllLines(ini), Has.Member("Left=100"))
             End Using
         Finally
             File.Delete(ini)
