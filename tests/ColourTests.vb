@@ -27,7 +27,7 @@ Public Class ColourTests
         Dim red As LinkLabel = Editor.ColorsPanel.Controls(2)
 
         PickColour(red, Color.FromArgb(0, 0, 255))
-        Assert.That(List.Items.Cast(Of ListViewItem).Select(Function(i) Colors.ColorToRGB(i.ForeColor)), [Is].EqualTo({"#0000FF", "#00FF00", "#0000FF"}))
+        Assert.That(RowColours(), [Is].EqualTo({"#0000FF", "#00FF00", "#0000FF"}))
         Assert.That(red.Text, [Is].EqualTo("■ #0000FF"))
 
         PickColour(Editor.AppendForeColorLabel, Color.FromArgb(1, 2, 3))

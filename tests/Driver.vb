@@ -72,6 +72,10 @@ Public MustInherit Class MainFormFixture
         Return List.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray()
     End Function
 
+    Protected Function RowColours() As String()
+        Return List.Items.Cast(Of ListViewItem).Select(Function(i) DOL_LogEditor.L3.Util.Colors.ColorToRGB(i.ForeColor)).ToArray()
+    End Function
+
     Protected Function SelectedRows() As Integer()
         Return List.SelectedIndices.Cast(Of Integer).ToArray()
     End Function

@@ -3,10 +3,6 @@ Imports DOL_LogEditor.L3.Util
 Public Class FileTests
     Inherits MainFormFixture
 
-    Private Function RowColours() As String()
-        Return List.Items.Cast(Of ListViewItem).Select(Function(i) Colors.ColorToRGB(i.ForeColor)).ToArray()
-    End Function
-
     Private Function ColourLinks() As String()
         Return Editor.ColorsPanel.Controls.Cast(Of Control).Skip(2).Select(Function(c) c.Text).ToArray()
     End Function
