@@ -36,6 +36,18 @@ Public Class StartTests
     End Sub
 
     <Test>
+    Public Sub ASettingLongerThanSixteenCharactersReadsBackWhole()
+        Dim settings As String = Path.GetTempFileName()
+        Using form As New Form
+            Dim keeper As New DOL_LogEditor.L3.FormInfoKeeper(form, settings, "MainForm")
+            Dim text As String = New String("x"c, 100)
+            keeper.PutSetting("Note", text, True)
+            Assert.That(keeper.GetSetting("Note"), [Is].EqualTo(text))
+        End Using
+        File.Delete(settings)
+    End Sub
+
+    <Test>
     Public Sub APlacePartlyOffTheScreenIsNotKept()
         File.Delete(ini)
         Try

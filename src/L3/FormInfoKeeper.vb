@@ -52,7 +52,7 @@ Friend Class FormInfoKeeper
         ' the form being repositioned.
         _form.StartPosition = FormStartPosition.Manual
 
-        Dim Sb As New StringBuilder
+        Dim Sb As New StringBuilder(BUFF_LEN)
 
         'Top
         GetPrivateProfileString(_section, "Top", -1, Sb, BUFF_LEN, _filePath)
@@ -175,7 +175,7 @@ Friend Class FormInfoKeeper
     Public Function GetSetting(ByVal key As String, Optional ByVal defaultValue As String = "") As String
         Dim Result As String = String.Empty
 
-        Dim SB As New StringBuilder
+        Dim SB As New StringBuilder(BUFF_LEN)
 
         GetPrivateProfileString(_section, key, defaultValue, SB, BUFF_LEN, _filePath)
 
