@@ -29,6 +29,15 @@ Public Class StartTests
                 again.Show()
                 Application.DoEvents()
                 Assert.That(again.Bounds, [Is].EqualTo(New Rectangle(120, 90, 700, 500)))
+
+                ' Closed minimized, it keeps that state and the size it had before.
+                again.WindowState = FormWindowState.Minimized
+                For i As Integer = 1 To 20
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(50)
+                Next
+                again.Close()
+                Assert.That(File.ReadAllLines(ini), Has.Member("WindowState=1").And.Member("Width=700"))
             End Using
         Finally
             File.Delete(ini)

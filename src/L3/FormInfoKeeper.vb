@@ -99,7 +99,7 @@ Friend Class FormInfoKeeper
             Return
         End If
 
-        _windowState = _windowState
+        _windowState = _form.WindowState
 
         ' Size is cached only in the Normal state, so maximized or minimized bounds never replace
         ' the restored size.
@@ -123,7 +123,7 @@ Friend Class FormInfoKeeper
             Return
         End If
 
-        _windowState = _windowState
+        _windowState = _form.WindowState
 
         If _form.WindowState <> FormWindowState.Normal Then
             Return
