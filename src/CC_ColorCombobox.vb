@@ -9,7 +9,7 @@ Friend Class CC_ColorCombobox
 
     Public Overloads Function AddItem(ByVal text As String, ByVal fontColor As Color, ByVal backColor As Color) As Integer
         Dim newItem As New ComboBoxItem(text, fontColor, backColor)
-        Me.Items.Add(newItem)
+        Return Me.Items.Add(newItem)
     End Function
 
     ''' <summary>

@@ -110,6 +110,7 @@ Public Class ExtractSelectForm
 
         e.DrawBackground()
         e.Graphics.DrawString(InputColorString, e.Font, InputColorBrush, rectangle)
+        InputColorBrush.Dispose()
         e.DrawFocusRectangle()
 
 

@@ -462,6 +462,7 @@ Public Class MainForm
                 If (needFocus) Then
                     item.Focused = True
                     item.EnsureVisible()
+                    needFocus = False
                 End If
 
             Next
@@ -493,6 +494,7 @@ Public Class MainForm
                 If (needFocus) Then
                     item.Focused = True
                     item.EnsureVisible()
+                    needFocus = False
                 End If
 
             Next
@@ -898,7 +900,7 @@ Public Class MainForm
         ' Keeps the first two controls, BackColorLabel and AppendForeColorLabel, and drops the
         ' per-color links left over from the previous file.
         For i As Integer = ColorsPanel.Controls.Count - 1 To 2 Step -1
-            ColorsPanel.Controls.RemoveAt(i)
+            ColorsPanel.Controls(i).Dispose()
         Next
 
         Dim addedItem As ListViewItem
