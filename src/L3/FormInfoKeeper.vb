@@ -11,8 +11,7 @@ Namespace L3
 Friend Class FormInfoKeeper
 
     Private Shared Function WritePrivateProfileString(ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
-        Dim SFile As String = lpFileName.Clone
-        Return _WritePrivateProfileString(lpAppName, lpKeyName, lpString, SFile)
+        Return _WritePrivateProfileString(lpAppName, lpKeyName, lpString, lpFileName)
     End Function
     ''' <summary>
     ''' The ANSI entry point is used, so characters outside the ANSI code page in keys, values or
@@ -21,10 +20,7 @@ Friend Class FormInfoKeeper
     Private Declare Function _WritePrivateProfileString Lib "KERNEL32.DLL" Alias "WritePrivateProfileStringA" (ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
 
     Private Shared Function GetPrivateProfileString(ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByRef lpReturnedString As StringBuilder, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
-        Dim SB As System.Text.StringBuilder = lpReturnedString
-        Dim nS As Integer = nSize
-        Dim lpF As String = lpFileName.Clone()
-        Return _GetPrivateProfileString(lpAppName, lpKeyName, lpDefault, SB, nS, lpF)
+        Return _GetPrivateProfileString(lpAppName, lpKeyName, lpDefault, lpReturnedString, nSize, lpFileName)
     End Function
     Private Declare Function _GetPrivateProfileString Lib "KERNEL32.DLL" Alias "GetPrivateProfileStringA" (ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As System.Text.StringBuilder, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
 
