@@ -1,6 +1,6 @@
 ''' <summary>
 ''' A label shown as an underlined, clickable link. Its own colour properties hide those of Label.
-''' SerColor copies the colours actually painted into the base properties, choosing them by button
+''' SetColor copies the colours actually painted into the base properties, choosing them by button
 ''' type, checked state and mouse hover.
 ''' </summary>
 Friend Class CC_LinkLabel
@@ -65,7 +65,7 @@ Friend Class CC_LinkLabel
             ' Changing the type recolours at once, because Toggle shows the checked colours and
             ' Button never does.
             Me._buttonType = value
-            Me.SerColor()
+            Me.SetColor()
         End Set
     End Property
 
@@ -79,7 +79,7 @@ Friend Class CC_LinkLabel
         End Get
         Set(ByVal value As Boolean)
             Me._checked = value
-            Me.SerColor()
+            Me.SetColor()
             ' The event is raised only for a Toggle placed on a parent whose handle exists, so
             ' values set while the form is being built fire nothing. It is raised even when the
             ' value did not change, and e is Nothing.
@@ -99,7 +99,7 @@ Friend Class CC_LinkLabel
         End Get
         Set(ByVal value As Color)
             Me._foreColor = value
-            Me.SerColor()
+            Me.SetColor()
         End Set
     End Property
 
@@ -113,7 +113,7 @@ Friend Class CC_LinkLabel
         End Get
         Set(ByVal value As Color)
             Me._backColor = value
-            Me.SerColor()
+            Me.SetColor()
         End Set
     End Property
 
@@ -127,7 +127,7 @@ Friend Class CC_LinkLabel
         End Get
         Set(ByVal value As Color)
             Me._foreColor_Checked = value
-            Me.SerColor()
+            Me.SetColor()
         End Set
     End Property
 
@@ -141,7 +141,7 @@ Friend Class CC_LinkLabel
         End Get
         Set(ByVal value As Color)
             Me._backColor_Checked = value
-            Me.SerColor()
+            Me.SetColor()
         End Set
     End Property
 
@@ -155,7 +155,7 @@ Friend Class CC_LinkLabel
         End Get
         Set(ByVal value As Color)
             Me._foreColor_Hover = value
-            Me.SerColor()
+            Me.SetColor()
         End Set
     End Property
 
@@ -169,7 +169,7 @@ Friend Class CC_LinkLabel
         End Get
         Set(ByVal value As Color)
             Me._backColor_Hover = value
-            Me.SerColor()
+            Me.SetColor()
         End Set
     End Property
 
@@ -178,7 +178,7 @@ Friend Class CC_LinkLabel
     '********************************
 
     Private Sub CC_LinkLabel_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Me.MouseDown
-        ' Every left press flips Checked, also for the Button type, where SerColor ignores it and
+        ' Every left press flips Checked, also for the Button type, where SetColor ignores it and
         ' no event is raised. The press also recolours, so the hover colours are gone until the
         ' mouse moves again.
         If e.Button = System.Windows.Forms.MouseButtons.Left Then
@@ -190,7 +190,7 @@ Friend Class CC_LinkLabel
     ''' The hover colours are reapplied on every move, and they also cover the checked colours while
     ''' the pointer is over the label.
     ''' </summary>
-    Private Sub CC_LabelButton_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
+    Private Sub CC_LinkLabel_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
         ' カラー一括設定
         MyBase.ForeColor = Me.ForeColor_Hover
         MyBase.BackColor = Me.BackColor_Hover
@@ -199,16 +199,16 @@ Friend Class CC_LinkLabel
     ''' <summary>
     ''' Leaving restores the normal or checked colours.
     ''' </summary>
-    Private Sub CC_LabelButton_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.MouseLeave
+    Private Sub CC_LinkLabel_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.MouseLeave
         ' カラー一括設定
-        Me.SerColor()
+        Me.SetColor()
     End Sub
 
     '********************************
     ' メソッド
     '********************************
 
-    Private Sub SerColor()
+    Private Sub SetColor()
         ' カラー一括設定
         Select Case Me.ButtonType
             Case eButtonType.Button
