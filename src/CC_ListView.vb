@@ -129,10 +129,10 @@ Friend Class CC_ListView
             ' 変更前アイテム
             Dim selected As ListViewItem = CType(Me.Items(No).Clone, ListViewItem)
             ' 変更後アイテム
-            Dim focusedBefor As ListViewItem = CType(Me.Items(No - 1).Clone, ListViewItem)
+            Dim neighbor As ListViewItem = CType(Me.Items(No - 1).Clone, ListViewItem)
             ' Clones are stored because a ListViewItem can be in only one place in a list. With 2
             ' and 3 selected and taken in that order, old 2 ends at 1, old 3 at 2 and old 1 at 3.
-            Me.Items(No) = focusedBefor
+            Me.Items(No) = neighbor
             Me.Items(No - 1) = selected
 
             ' 選択フォーカス
@@ -173,10 +173,10 @@ Friend Class CC_ListView
             ' 変更前アイテム
             Dim selected As ListViewItem = CType(Me.Items(No).Clone, ListViewItem)
             ' 変更後アイテム
-            Dim focusedBefor As ListViewItem = CType(Me.Items(No + 1).Clone, ListViewItem)
+            Dim neighbor As ListViewItem = CType(Me.Items(No + 1).Clone, ListViewItem)
             ' The loop runs from the end of IndexList, mirroring the move up. With 2 and 3
             ' selected, old 3 ends at 4, old 2 at 3 and old 4 at 2.
-            Me.Items(No) = focusedBefor
+            Me.Items(No) = neighbor
             Me.Items(No + 1) = selected
 
             ' 選択フォーカス
