@@ -909,7 +909,7 @@ Public Class MainForm
         ' Every line before the first "<BODY " line is kept verbatim as header. After it, only
         ' "<FONT " lines become items, so "</BODY>" and anything following it are dropped and
         ' regenerated on save.
-        Dim favor As Boolean = True
+        Dim inHeader As Boolean = True
         Dim ForeColorList As New List(Of Color)
         Dim rgbText As String
 
@@ -917,7 +917,7 @@ Public Class MainForm
 
             If (line.StartsWith("<BODY ")) Then
 
-                favor = False
+                inHeader = False
 
                 ' Fixed offsets rely on the exact layout that SaveLogFile writes, <BODY
                 ' bgcolor="#rrggbb" text="#rrggbb">: the background hex starts at 15 (6 for "<BODY
@@ -933,7 +933,7 @@ Public Class MainForm
                 Me.AppendForeColorLabel.ForeColor = LogEditListView.ForeColor
                 Me.AppendForeColorLabel.LinkColor = LogEditListView.ForeColor
 
-            ElseIf (favor) Then
+            ElseIf (inHeader) Then
 
                 Me._headerLines.Add(line)
 
