@@ -6,7 +6,7 @@ Imports System.Reflection
 ''' </summary>
 Public MustInherit Class MainFormFixture
 
-    Private Const Hidden As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+    Friend Const Hidden As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
 
     Protected Editor As MainForm
     Protected List As ListView

@@ -1,8 +1,4 @@
-Imports System.Reflection
-
 Public Class StartTests
-
-    Private Const Hidden As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
 
     Private ReadOnly ini As String = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), "DOL_LogEditor.ini")
 
@@ -11,8 +7,8 @@ Public Class StartTests
         File.Delete(ini)
         Try
             Dim app As New Global.DOL_LogEditor.My.MyApplication
-            GetType(Global.DOL_LogEditor.My.MyApplication).GetMethod("OnCreateMainForm", Hidden).Invoke(app, Nothing)
-            Dim form As MainForm = GetType(Global.DOL_LogEditor.My.MyApplication).GetProperty("MainForm", Hidden).GetValue(app)
+            GetType(Global.DOL_LogEditor.My.MyApplication).GetMethod("OnCreateMainForm", MainFormFixture.Hidden).Invoke(app, Nothing)
+            Dim form As MainForm = GetType(Global.DOL_LogEditor.My.MyApplication).GetProperty("MainForm", MainFormFixture.Hidden).GetValue(app)
             form.Show()
             Application.DoEvents()
 
